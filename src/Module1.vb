@@ -12,7 +12,7 @@ Module Module1
         prKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Shell\LockScreen", False)
         flag = False
         While True
-            If prKey.GetValue("Active") = 1 Then
+            If prKey IsNot Nothing AndAlso prKey.GetValue("Active") = 1 Then
                 If flag = True Then
                     layoutChangeTime = 2000
                     Thread.Sleep(layoutChangeTime)

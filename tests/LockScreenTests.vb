@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
+Imports System.Threading.Tasks
 Imports Microsoft.Win32
 Imports Xunit
 
@@ -24,6 +25,8 @@ Public Class LockScreenTests
     Public Sub AppliesPortraitOncePerLockScreenActivation()
         Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", folder)
+        Dim keyless As Task = Task.Run(Sub() Assembly.Load("BackPortrait").EntryPoint.Invoke(Nothing, Nothing))
+        Assert.False(keyless.Wait(3000))
         Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Shell\LockScreen")
         key.SetValue("Active", 0)
         Console.SetOut(output)
