@@ -6,7 +6,6 @@ Module Module1
     Sub Main()
 
         Dim prKey As RegistryKey
-        Dim layoutChangeTime As Integer
         Dim flag As Boolean
 
         prKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Shell\LockScreen", False)
@@ -14,8 +13,7 @@ Module Module1
         While True
             If prKey IsNot Nothing AndAlso prKey.GetValue("Active") = 1 Then
                 If flag = True Then
-                    layoutChangeTime = 2000
-                    Thread.Sleep(layoutChangeTime)
+                    Thread.Sleep(2000)
                     Continue While
                 End If
 
