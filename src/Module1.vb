@@ -6,28 +6,28 @@ Module Module1
     Sub Main()
 
         Dim prKey As RegistryKey
-        Dim flag As Boolean
+        Dim portraitApplied As Boolean
 
         prKey = Registry.LocalMachine.OpenSubKey("Software\Microsoft\Shell\LockScreen", False)
-        flag = False
+        portraitApplied = False
         While True
             If prKey IsNot Nothing AndAlso prKey.GetValue("Active") = 1 Then
-                If flag = True Then
+                If portraitApplied = True Then
                     Thread.Sleep(2000)
                     Continue While
                 End If
 
                 ' Set before the attempt so portrait is applied only once per lock-screen
                 ' activation; cleared on failure so the next pass retries.
-                flag = True
+                portraitApplied = True
                 Try
                     Microsoft.WindowsCE.Forms.SystemSettings.ScreenOrientation = Microsoft.WindowsCE.Forms.ScreenOrientation.Angle0
                 Catch
-                    flag = False
+                    portraitApplied = False
                 End Try
             Else
                 ' Re-arms the one-time switch once the lock screen goes off.
-                flag = False
+                portraitApplied = False
             End If
 
             Thread.Sleep(2000)
