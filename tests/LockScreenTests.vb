@@ -21,19 +21,20 @@ Public Class LockScreenTests
         Return Switches()
     End Function
 
+    Private Function StartProgram() As Task
+        Return Task.Run(Sub() Assembly.Load("BackPortrait").EntryPoint.Invoke(Nothing, Nothing))
+    End Function
+
     <Fact>
     Public Sub AppliesPortraitOncePerLockScreenActivation()
         Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", folder)
-        Dim keyless As Task = Task.Run(Sub() Assembly.Load("BackPortrait").EntryPoint.Invoke(Nothing, Nothing))
-        Assert.False(keyless.Wait(3000))
+        Assert.False(StartProgram().Wait(3000))
         Dim key As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Microsoft\Shell\LockScreen")
         key.SetValue("Active", 0)
         Console.SetOut(output)
 
-        Dim program As New Thread(Sub() Assembly.Load("BackPortrait").EntryPoint.Invoke(Nothing, Nothing))
-        program.IsBackground = True
-        program.Start()
+        StartProgram()
 
         Thread.Sleep(5000)
         Assert.Equal(0, Switches())
