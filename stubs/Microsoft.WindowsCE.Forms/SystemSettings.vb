@@ -1,5 +1,5 @@
 ' Stand-in for the device's Microsoft.WindowsCE.Forms assembly (.NET Compact Framework):
-' where the device would turn its screen, it keeps the value and prints one line.
+' where the device would turn its screen, it prints one line.
 Namespace Microsoft.WindowsCE.Forms
 
     Public Enum ScreenOrientation
@@ -8,14 +8,8 @@ Namespace Microsoft.WindowsCE.Forms
 
     Public Class SystemSettings
 
-        Private Shared orientation As ScreenOrientation
-
-        Public Shared Property ScreenOrientation() As ScreenOrientation
-            Get
-                Return orientation
-            End Get
+        Public Shared WriteOnly Property ScreenOrientation() As ScreenOrientation
             Set(ByVal value As ScreenOrientation)
-                orientation = value
                 Console.WriteLine("Screen orientation set to " & value.ToString())
             End Set
         End Property
